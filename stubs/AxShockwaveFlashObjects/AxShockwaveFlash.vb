@@ -42,9 +42,13 @@ Public Class AxShockwaveFlash
         Invalidate()
     End Sub
 
-    Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
-        MyBase.OnMouseDown(e)
-        If e.Button <> MouseButtons.Left Then Return
+    ' A left press (WM_LBUTTONDOWN) is not handed on to the base control: Mono's mouse code would
+    ' still use this control after a handler has closed its form.
+    Protected Overrides Sub WndProc(ByRef m As Message)
+        If m.Msg <> &H201 Then
+            MyBase.WndProc(m)
+            Return
+        End If
         Me.Select()
         playing = Not playing
         Invalidate()
