@@ -32,10 +32,14 @@ Public Class Form1Tests
         Return Assert.Single(Application.OpenForms.Cast(Of Form)())
     End Function
 
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Private Shared Sub CloseAll()
         For Each f In Application.OpenForms.Cast(Of Form)().ToArray()
             f.Dispose()
         Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        CloseAll()
     End Sub
 
     <Fact>
@@ -77,14 +81,14 @@ Public Class Form1Tests
         Click(fm, 8)
         Click(fm, 12)
         Assert.IsType(Of Form10)(OnlyOpenForm())
-        Dispose()
+        CloseAll()
 
         fm = Open()
         Click(fm, 10)
         Click(fm, 1)
         Click(fm, 12)
         Assert.IsType(Of Form2)(OnlyOpenForm())
-        Dispose()
+        CloseAll()
 
         fm = Open()
         Click(fm, 12)
