@@ -11,12 +11,16 @@ Public Class Form1Tests
         Return fm
     End Function
 
+    Private Shared Function Flash(ByVal fm As Form, ByVal n As Integer) As Control
+        Return fm.Controls.Find("AxShockwaveFlash" & n, True)(0)
+    End Function
+
     Private Shared Function Movie(ByVal fm As Form, ByVal n As Integer) As String
-        Return fm.Controls.Find("AxShockwaveFlash" & n, True)(0).Text
+        Return Flash(fm, n).Text
     End Function
 
     Private Shared Sub Click(ByVal fm As Form, ByVal n As Integer)
-        Dim c As Control = fm.Controls.Find("AxShockwaveFlash" & n, True)(0)
+        Dim c = Flash(fm, n)
         Dim press = Message.Create(c.Handle, &H201, New IntPtr(1), New IntPtr(&H50005))
         GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {press})
         Application.DoEvents()
@@ -30,6 +34,16 @@ Public Class Form1Tests
 
     Private Shared Function OnlyOpenForm() As Form
         Return Assert.Single(Application.OpenForms.Cast(Of Form)())
+    End Function
+
+    ' Marks the given icons on a new selection screen, then presses start.
+    Private Shared Function StartAfter(ParamArray icons As Integer()) As Form
+        Dim fm = Open()
+        For Each n In icons
+            Click(fm, n)
+        Next
+        Click(fm, 12)
+        Return OnlyOpenForm()
     End Function
 
     Private Shared Sub CloseAll()
@@ -77,20 +91,12 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub StartOpensTheFirstMarkedExerciseOrShowsTheHint()
+        Assert.IsType(Of Form10)(StartAfter(8))
+        CloseAll()
+        Assert.IsType(Of Form2)(StartAfter(10, 1))
+        CloseAll()
+
         Dim fm = Open()
-        Click(fm, 8)
-        Click(fm, 12)
-        Assert.IsType(Of Form10)(OnlyOpenForm())
-        CloseAll()
-
-        fm = Open()
-        Click(fm, 10)
-        Click(fm, 1)
-        Click(fm, 12)
-        Assert.IsType(Of Form2)(OnlyOpenForm())
-        CloseAll()
-
-        fm = Open()
         Click(fm, 12)
         Assert.Same(fm, OnlyOpenForm())
         Assert.Equal(Application.StartupPath & "\sotuken\nosen.swf", Movie(fm, 16))
