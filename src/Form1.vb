@@ -311,10 +311,10 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' This handles AxShockwaveFlash12, the start button, despite its name. It opens only the first
-    ''' marked exercise in index order, and the other marks stay set in cr.
+    ''' The start button opens only the first marked exercise in index order, and the other marks
+    ''' stay set in cr.
     ''' </summary>
-    Private Sub AxShockwaveFlash13_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles AxShockwaveFlash12.Enter
+    Private Sub AxShockwaveFlash12_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles AxShockwaveFlash12.Enter
 
         If (cr(0) = 1 Or cr(1) = 1 Or cr(2) = 1 Or cr(3) = 1 Or cr(4) = 1 Or cr(5) = 1 Or cr(6) = 1 Or cr(7) = 1 Or cr(8) = 1 Or cr(9) = 1) Then
             ' Cleared before Close so the Closed handler does not exit the application.
@@ -381,9 +381,9 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' This handles AxShockwaveFlash13, the back button, despite its name.
+    ''' The back button.
     ''' </summary>
-    Private Sub AxShockwaveFlash12_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles AxShockwaveFlash13.Enter
+    Private Sub AxShockwaveFlash13_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles AxShockwaveFlash13.Enter
             flg = False
             Dim fm As Form12 = New Form12
             fm.Visible = True
