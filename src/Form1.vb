@@ -150,10 +150,9 @@ Partial Public Class Form1
 	''' Re-apply the clip on each move over the background so it follows the form's current bounds.
 	''' Location and Size are screen coordinates and include the border.
 	''' </summary>
-	Private Sub Form1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox1.MouseMove
+	Private Sub PictureBox1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox1.MouseMove
 		' マウスカーソルを指定した範囲から出ないようにする
-		Dim win As Rectangle = New Rectangle(Me.Location, Me.Size)
-		System.Windows.Forms.Cursor.Clip = win
+		System.Windows.Forms.Cursor.Clip = New Rectangle(Me.Location, Me.Size)
 
 	End Sub
      
